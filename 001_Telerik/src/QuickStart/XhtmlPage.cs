@@ -1,0 +1,11 @@
+using System.Web.UI;
+
+namespace Telerik.QuickStart
+{
+	/// <summary>
+	/// The base class of the QuickStart example pages.
+	/// </summary>
+	public class XhtmlPage : Page
+	{
+	}
+}
