@@ -320,6 +320,7 @@ namespace Telerik.WebControls
 		/// <summary>
 		/// The orientation of the root items.
 		/// </summary>
+		[ClientSerializable]
 		[Category("Appearance")]
 		[DefaultValue(ItemFlow.Horizontal)]
 		public ItemFlow Flow
