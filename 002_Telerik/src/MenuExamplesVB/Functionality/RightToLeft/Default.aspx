@@ -2,6 +2,7 @@
 <!DOCTYPE html>
 <html dir="rtl">
 <head>
+	<meta charset="utf-8" />
 	<title>RadMenu - Right to left</title>
 </head>
 <body>
