@@ -12,6 +12,8 @@ using Telerik.WebControls.Ide.IntelliSense.RadMenu;
 using Telerik.WebControls.Serialization.Menu;
 
 [assembly: WebResource("Telerik.WebControls.RadMenu.js", "text/javascript")]
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("DesignerHost")]
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("RadMenu.Tests")]
 
 namespace Telerik.WebControls
 {

@@ -1,0 +1,73 @@
+using System.Reflection;
+using System.Windows.Forms;
+using Telerik.WebControls;
+using Telerik.WebControls.Design;
+using Xunit;
+
+namespace RadMenu.Tests
+{
+	/// <summary>
+	/// The "Build RadMenu..." dialog driven over a menu, as its buttons and tree are used (under Xvfb).
+	/// </summary>
+	public class BuilderTests
+	{
+		private static string Tree(RadMenuItemCollection items)
+		{
+			string tree = "";
+			foreach (RadMenuItem item in items)
+				tree += item.Text + (item.Items.Count > 0 ? "(" + Tree(item.Items) + ")" : "") + " ";
+			return tree.Trim();
+		}
+
+		[Fact]
+		public void BuilderEditsTheMenusItems()
+		{
+			Telerik.WebControls.RadMenu menu = new Telerik.WebControls.RadMenu();
+			RadMenuItem file = new RadMenuItem();
+			file.Text = "File";
+			menu.Items.Add(file);
+			RadMenuEditorForm form = new RadMenuEditorForm(menu);
+			form.Show();
+			Application.DoEvents();
+			TreeView tree = (TreeView)form.Controls["treeView"];
+			PropertyGrid grid = (PropertyGrid)form.Controls["propertyGrid"];
+			Assert.Equal("File", tree.Nodes[0].Text);
+			Assert.Same(file, grid.SelectedObject);
+
+			Press(form, "addRootItemButton");
+			Press(form, "addRootItemButton");
+			Assert.Equal("File Root RadMenuItem 2 Root RadMenuItem 3", Tree(menu.Items));
+			tree.SelectedNode = tree.Nodes[0];
+			Press(form, "addChildItemButton");
+			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 2 Root RadMenuItem 3", Tree(menu.Items));
+
+			typeof(TreeView).GetMethod("OnAfterLabelEdit", BindingFlags.Instance | BindingFlags.NonPublic)
+				.Invoke(tree, new object[] { new NodeLabelEditEventArgs(tree.Nodes[1], "Edit") });
+			Assert.Equal("File(Child RadMenuItem 1) Edit Root RadMenuItem 3", Tree(menu.Items));
+
+			tree.SelectedNode = tree.Nodes[2];
+			Press(form, "moveUpButton");
+			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 3 Edit", Tree(menu.Items));
+			Press(form, "makeChildButton");
+			Assert.Equal("File(Child RadMenuItem 1 Root RadMenuItem 3) Edit", Tree(menu.Items));
+			Press(form, "moveUpButton");
+			Assert.Equal("File(Root RadMenuItem 3 Child RadMenuItem 1) Edit", Tree(menu.Items));
+			Press(form, "moveDownButton");
+			Assert.Equal("File(Child RadMenuItem 1 Root RadMenuItem 3) Edit", Tree(menu.Items));
+			Press(form, "makeSiblingButton");
+			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 3 Edit", Tree(menu.Items));
+			Assert.Same(menu, menu.Items[1].Owner);
+			Press(form, "removeButton");
+			Assert.Equal("File(Child RadMenuItem 1) Edit", Tree(menu.Items));
+
+			Press(form, "btnOK");
+			Assert.Equal(DialogResult.OK, form.DialogResult);
+		}
+
+		private static void Press(Form form, string button)
+		{
+			((Button)form.Controls[button]).PerformClick();
+			Application.DoEvents();
+		}
+	}
+}
