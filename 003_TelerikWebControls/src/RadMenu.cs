@@ -572,10 +572,12 @@ namespace Telerik.WebControls
 
 		protected override void Render(HtmlTextWriter writer)
 		{
+			// once a page; at design time there is no request, and no script
 			string skinKey = "RadMenuSkin:" + SkinsPath + "/" + Skin;
-			if (!Context.Items.Contains(skinKey))
+			if (DesignMode || !Context.Items.Contains(skinKey))
 			{
-				Context.Items[skinKey] = true;
+				if (!DesignMode)
+					Context.Items[skinKey] = true;
 				writer.AddAttribute(HtmlTextWriterAttribute.Rel, "stylesheet");
 				writer.AddAttribute(HtmlTextWriterAttribute.Type, "text/css");
 				writer.AddAttribute(HtmlTextWriterAttribute.Href, ResolveUrl(SkinsPath + "/" + Skin + "/styles.css"));
@@ -599,8 +601,13 @@ namespace Telerik.WebControls
 			writer.RenderEndTag();
 			writer.RenderEndTag();
 
+			if (DesignMode)
+				return;
 			foreach (RadMenuItem item in GetAllItems())
-				Page.ClientScript.RegisterForEventValidation(UniqueID, GetItemPath(item));
+			{
+				if (ItemClick != null && item.Enabled && item.NavigateUrl.Length == 0)
+					Page.ClientScript.RegisterForEventValidation(UniqueID, GetItemPath(item));
+			}
 
 			writer.AddAttribute(HtmlTextWriterAttribute.Type, "text/javascript");
 			writer.RenderBeginTag(HtmlTextWriterTag.Script);
