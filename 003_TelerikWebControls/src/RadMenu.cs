@@ -567,7 +567,6 @@ namespace Telerik.WebControls
 				}
 			}
 			Page.ClientScript.GetPostBackEventReference(this, string.Empty);
-			Page.ClientScript.RegisterClientScriptResource(typeof(RadMenu), ScriptName);
 		}
 
 		protected override void Render(HtmlTextWriter writer)
@@ -609,6 +608,14 @@ namespace Telerik.WebControls
 					Page.ClientScript.RegisterForEventValidation(UniqueID, GetItemPath(item));
 			}
 
+			if (!Context.Items.Contains(ScriptName))
+			{
+				Context.Items[ScriptName] = true;
+				writer.AddAttribute(HtmlTextWriterAttribute.Src, Page.ClientScript.GetWebResourceUrl(typeof(RadMenu), ScriptName));
+				writer.AddAttribute(HtmlTextWriterAttribute.Type, "text/javascript");
+				writer.RenderBeginTag(HtmlTextWriterTag.Script);
+				writer.RenderEndTag();
+			}
 			writer.AddAttribute(HtmlTextWriterAttribute.Type, "text/javascript");
 			writer.RenderBeginTag(HtmlTextWriterTag.Script);
 			writer.Write("window[{0}] = new RadMenuClass({0}, {1}, {2}, {3});",

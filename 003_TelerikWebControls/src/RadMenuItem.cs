@@ -31,6 +31,8 @@ namespace Telerik.WebControls
 		{
 			_items = new RadMenuItemCollection(this);
 			_attributes = new AttributeCollection(_attributeState);
+			// the menu saves the items' state through its Items, in their order; the page's own
+			// saving of child controls, by their place in Controls, leaves them out
 			EnableViewState = false;
 		}
 

@@ -24,6 +24,11 @@ namespace RadMenu.Tests
 		public void ServerEventsShowsThePathOfTheClickedItem()
 		{
 			IWebDriver browser = Site.Open(Examples + "MenuExamplesCSharp/Menu/Examples/Design/ServerEvents/DefaultCS.aspx");
+			Assert.Equal(3, browser.FindElements(By.CssSelector("#Menu1 > ul > li")).Count);
+			Assert.Equal(1, browser.FindElements(By.CssSelector("#Menu1 > ul > li > div.rmSlide > ul > li > div.rmSlide li")).Count);
+			Assert.Equal("rmItem rmDisabled", browser.FindElement(By.XPath("//span[text()='Save']/../..")).GetAttribute("class"));
+			Assert.EndsWith("/RadControls/Menu/Skins/Default/styles.css", browser.FindElement(By.CssSelector("link[rel=stylesheet]")).GetAttribute("href"));
+			Assert.Equal("RadMenu RadMenu_Default", browser.FindElement(By.Id("Menu1")).GetAttribute("class"));
 			Site.ClickItem("Menu1", "Recent");
 			Assert.Equal("Server event raised -- you clicked: File > Open > Recent", browser.FindElement(By.Id("Message")).Text);
 			Site.PostBack(delegate { browser.FindElement(By.Id("Button1")).Click(); });
@@ -65,8 +70,7 @@ namespace RadMenu.Tests
 				Assert.Equal("Home,Products,Web Controls,Menu,Tree,Desktop Controls,About", Site.Run("return RadMenu1.AllItems.map(function (i) { return i.Text; }).join()"));
 				Assert.Equal("new", Site.Run("return RadMenu1.FindItemByText('Menu').GetAttribute('Tag')"));
 				Assert.Equal("Right", Site.Run("return RadMenu1.FindItemByText('Web Controls').GroupSettings.ExpandDirection"));
-				Assert.Equal("rmItem rmDisabled", browser.FindElement(By.XPath("//span[text()='Desktop Controls']/../..")).GetAttribute("class"));
-				Assert.EndsWith("/RadControls/Menu/Skins/Default/styles.css", browser.FindElement(By.CssSelector("link[rel=stylesheet]")).GetAttribute("href"));
+				Assert.Equal(false, Site.Run("return RadMenu1.FindItemByText('Desktop Controls').Enabled"));
 				Site.PostBack(delegate { browser.FindElement(By.Id("Button1")).Click(); });
 			}
 		}

@@ -16,7 +16,7 @@
 								<radM:RadMenuItem Text="Recent" />
 							</Items>
 						</radM:RadMenuItem>
-						<radM:RadMenuItem Text="Save" />
+						<radM:RadMenuItem Text="Save" Enabled="false" />
 					</Items>
 				</radM:RadMenuItem>
 				<radM:RadMenuItem Text="Edit">
