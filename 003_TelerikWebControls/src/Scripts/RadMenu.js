@@ -29,6 +29,7 @@ RadMenuClass.AddStyles = function ()
 		".RadMenu li.rmItem{position:relative}" +
 		".RadMenu ul.rmHorizontal>li{display:inline-block;vertical-align:top}" +
 		".RadMenu ul.rmVertical>li{display:block}" +
+		".RadMenu ul.rmRootGroup.rmVertical{display:inline-block;vertical-align:top}" +
 		".RadMenu div.rmSlide{display:none;position:absolute;z-index:1000}" +
 		".RadMenu a.rmLink{display:block;white-space:nowrap;text-decoration:none}" +
 		".RadMenu .rmDisabled>a.rmLink{cursor:default}";

@@ -6,7 +6,7 @@
 </head>
 <body>
 	<form id="Form1" runat="server">
-		<table style="margin: 150px 250px; border-spacing: 40px">
+		<table style="margin: 150px 40px; border-spacing: 80px 40px">
 			<tr>
 				<td>
 					<radM:RadMenu ID="RadMenu1" runat="server">
