@@ -28,11 +28,6 @@ namespace Telerik.WebControls
 			return ClientSerializer.Serialize(this);
 		}
 
-		public override string ToString()
-		{
-			return string.Empty;
-		}
-
 		protected class StateView
 		{
 			private string _name;
