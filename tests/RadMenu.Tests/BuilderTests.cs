@@ -11,14 +11,6 @@ namespace RadMenu.Tests
 	/// </summary>
 	public class BuilderTests
 	{
-		private static string Tree(RadMenuItemCollection items)
-		{
-			string tree = "";
-			foreach (RadMenuItem item in items)
-				tree += item.Text + (item.Items.Count > 0 ? "(" + Tree(item.Items) + ")" : "") + " ";
-			return tree.Trim();
-		}
-
 		[Fact]
 		public void BuilderEditsTheMenusItems()
 		{
@@ -36,29 +28,29 @@ namespace RadMenu.Tests
 
 			Press(form, "addRootItemButton");
 			Press(form, "addRootItemButton");
-			Assert.Equal("File Root RadMenuItem 2 Root RadMenuItem 3", Tree(menu.Items));
+			Assert.Equal("File Root RadMenuItem 2 Root RadMenuItem 3", MenuTreeTests.Tree(menu.Items));
 			tree.SelectedNode = tree.Nodes[0];
 			Press(form, "addChildItemButton");
-			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 2 Root RadMenuItem 3", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 2 Root RadMenuItem 3", MenuTreeTests.Tree(menu.Items));
 
 			typeof(TreeView).GetMethod("OnAfterLabelEdit", BindingFlags.Instance | BindingFlags.NonPublic)
 				.Invoke(tree, new object[] { new NodeLabelEditEventArgs(tree.Nodes[1], "Edit") });
-			Assert.Equal("File(Child RadMenuItem 1) Edit Root RadMenuItem 3", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1) Edit Root RadMenuItem 3", MenuTreeTests.Tree(menu.Items));
 
 			tree.SelectedNode = tree.Nodes[2];
 			Press(form, "moveUpButton");
-			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 3 Edit", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 3 Edit", MenuTreeTests.Tree(menu.Items));
 			Press(form, "makeChildButton");
-			Assert.Equal("File(Child RadMenuItem 1 Root RadMenuItem 3) Edit", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1 Root RadMenuItem 3) Edit", MenuTreeTests.Tree(menu.Items));
 			Press(form, "moveUpButton");
-			Assert.Equal("File(Root RadMenuItem 3 Child RadMenuItem 1) Edit", Tree(menu.Items));
+			Assert.Equal("File(Root RadMenuItem 3 Child RadMenuItem 1) Edit", MenuTreeTests.Tree(menu.Items));
 			Press(form, "moveDownButton");
-			Assert.Equal("File(Child RadMenuItem 1 Root RadMenuItem 3) Edit", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1 Root RadMenuItem 3) Edit", MenuTreeTests.Tree(menu.Items));
 			Press(form, "makeSiblingButton");
-			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 3 Edit", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1) Root RadMenuItem 3 Edit", MenuTreeTests.Tree(menu.Items));
 			Assert.Same(menu, menu.Items[1].Owner);
 			Press(form, "removeButton");
-			Assert.Equal("File(Child RadMenuItem 1) Edit", Tree(menu.Items));
+			Assert.Equal("File(Child RadMenuItem 1) Edit", MenuTreeTests.Tree(menu.Items));
 
 			Press(form, "btnOK");
 			Assert.Equal(DialogResult.OK, form.DialogResult);

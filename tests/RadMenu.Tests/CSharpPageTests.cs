@@ -10,14 +10,24 @@ namespace RadMenu.Tests
 	{
 		private const string Examples = "/001_Telerik/src/";
 
+		private static object Focused()
+		{
+			return Site.Run("return Array.from(document.querySelectorAll('#RadMenu1 li.focused')).map(function (li) { return li.querySelector('span').textContent; }).join()");
+		}
+
+		private static object ItemTexts()
+		{
+			return Site.Run("return RadMenu1.AllItems.map(function (i) { return i.Text; }).join()");
+		}
+
 		[Fact]
 		public void ShowPathMarksTheClickedItemAndItsAncestorsOnly()
 		{
 			Site.Open(Examples + "MenuExamplesCS/Programming/ShowPath/Default.aspx");
 			Site.ClickItem("RadMenu1", "Grid");
-			Assert.Equal("Products,Controls,Grid", Site.Run("return Array.from(document.querySelectorAll('#RadMenu1 li.focused')).map(function (li) { return li.querySelector('span').textContent; }).join()"));
+			Assert.Equal("Products,Controls,Grid", Focused());
 			Site.ClickItem("RadMenu1", "Forums");
-			Assert.Equal("Support,Forums", Site.Run("return Array.from(document.querySelectorAll('#RadMenu1 li.focused')).map(function (li) { return li.querySelector('span').textContent; }).join()"));
+			Assert.Equal("Support,Forums", Focused());
 		}
 
 		[Fact]
@@ -40,9 +50,9 @@ namespace RadMenu.Tests
 		{
 			Site.Open(Examples + "MenuExamplesCSharp/Menu/Examples/Programming/MultipleMenus/DefaultCS.aspx");
 			Site.ClickItem("Menu1", "Europe");
-			Assert.Equal("France,Paris,Lyon,Italy,Rome", Site.Run("return RadMenu1.AllItems.map(function (i) { return i.Text; }).join()"));
+			Assert.Equal("France,Paris,Lyon,Italy,Rome", ItemTexts());
 			Site.ClickItem("Menu1", "America");
-			Assert.Equal("Canada,Toronto,Mexico", Site.Run("return RadMenu1.AllItems.map(function (i) { return i.Text; }).join()"));
+			Assert.Equal("Canada,Toronto,Mexico", ItemTexts());
 		}
 
 		[Fact]
@@ -67,7 +77,7 @@ namespace RadMenu.Tests
 			IWebDriver browser = Site.Open(Examples + "MenuExamplesCSharp/Programming/XmlDefinition/DefaultCS.aspx");
 			for (int i = 0; i < 2; i++)
 			{
-				Assert.Equal("Home,Products,Web Controls,Menu,Tree,Desktop Controls,About", Site.Run("return RadMenu1.AllItems.map(function (i) { return i.Text; }).join()"));
+				Assert.Equal("Home,Products,Web Controls,Menu,Tree,Desktop Controls,About", ItemTexts());
 				Assert.Equal("new", Site.Run("return RadMenu1.FindItemByText('Menu').GetAttribute('Tag')"));
 				Assert.Equal("Right", Site.Run("return RadMenu1.FindItemByText('Web Controls').GroupSettings.ExpandDirection"));
 				Assert.Equal(false, Site.Run("return RadMenu1.FindItemByText('Desktop Controls').Enabled"));

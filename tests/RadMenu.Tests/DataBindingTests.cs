@@ -29,14 +29,6 @@ namespace RadMenu.Tests
 			return links;
 		}
 
-		private static string Tree(RadMenuItemCollection items)
-		{
-			string tree = "";
-			foreach (RadMenuItem item in items)
-				tree += item.Text + (item.Items.Count > 0 ? "(" + Tree(item.Items) + ")" : "") + " ";
-			return tree.Trim();
-		}
-
 		private static Telerik.WebControls.RadMenu HierarchicalMenu(object dataSource)
 		{
 			Telerik.WebControls.RadMenu menu = new Telerik.WebControls.RadMenu();
@@ -53,7 +45,7 @@ namespace RadMenu.Tests
 			Telerik.WebControls.RadMenu menu = HierarchicalMenu(Links());
 			menu.DataBind();
 
-			Assert.Equal("Products(Menu(Examples) Grid) Support", Tree(menu.Items));
+			Assert.Equal("Products(Menu(Examples) Grid) Support", MenuTreeTests.Tree(menu.Items));
 			RadMenuItem examples = menu.FindItemByText("Examples");
 			Assert.Equal(2, examples.Level);
 			Assert.Same(menu.FindItemByText("Menu"), examples.Parent);
@@ -67,7 +59,7 @@ namespace RadMenu.Tests
 			Telerik.WebControls.RadMenu menu = HierarchicalMenu(view);
 			menu.DataBind();
 
-			Assert.Equal("Products(Menu(Examples)) Support", Tree(menu.Items));
+			Assert.Equal("Products(Menu(Examples)) Support", MenuTreeTests.Tree(menu.Items));
 		}
 
 		[Fact]
@@ -100,7 +92,7 @@ namespace RadMenu.Tests
 			menu.DataTextFormatString = "[{0}]";
 			menu.DataBind();
 
-			Assert.Equal("[Home] [About]", Tree(menu.Items));
+			Assert.Equal("[Home] [About]", MenuTreeTests.Tree(menu.Items));
 			Assert.Equal("a", menu.Items[1].Value);
 			Assert.Equal("~/About.aspx", menu.Items[1].NavigateUrl);
 		}
@@ -112,7 +104,7 @@ namespace RadMenu.Tests
 			menu.DataSource = new[] { "One", "Two" };
 			menu.DataBind();
 
-			Assert.Equal("One Two", Tree(menu.Items));
+			Assert.Equal("One Two", MenuTreeTests.Tree(menu.Items));
 		}
 	}
 }

@@ -27,7 +27,10 @@ namespace RadMenu.Tests
 			return menu;
 		}
 
-		private static string Tree(RadMenuItemCollection items)
+		/// <summary>
+		/// The items as "Text(children) Text", with (disabled) and the custom attribute Key as [Key].
+		/// </summary>
+		internal static string Tree(RadMenuItemCollection items)
 		{
 			string tree = "";
 			foreach (RadMenuItem item in items)
