@@ -151,7 +151,7 @@ namespace Telerik.WebControls
 				return string.Empty;
 			}
 
-			return pd.GetValue(dataItem).ToString();
+			return Convert.ToString(pd.GetValue(dataItem));
 		}
 		
 		private RadMenuItem CreateMenuItem(object dataItem, string dataMember, int depth) 

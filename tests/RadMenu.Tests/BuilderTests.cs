@@ -54,6 +54,16 @@ namespace RadMenu.Tests
 
 			Press(form, "btnOK");
 			Assert.Equal(DialogResult.OK, form.DialogResult);
+
+			form = new RadMenuEditorForm(menu);
+			form.Show();
+			Application.DoEvents();
+			tree = (TreeView)form.Controls["treeView"];
+			Press(form, "addRootItemButton");
+			tree.SelectedNode = tree.Nodes[0];
+			Press(form, "removeButton");
+			Press(form, "btnCancel");
+			Assert.Equal("File(Child RadMenuItem 1) Edit", MenuTreeTests.Tree(menu.Items));
 		}
 
 		private static void Press(Form form, string button)

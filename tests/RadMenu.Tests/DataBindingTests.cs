@@ -105,6 +105,14 @@ namespace RadMenu.Tests
 			menu.DataBind();
 
 			Assert.Equal("One Two", MenuTreeTests.Tree(menu.Items));
+
+			menu = new Telerik.WebControls.RadMenu();
+			menu.DataSource = new[] { new { Title = "Home", Url = "~/Default.aspx" }, new { Title = "Soon", Url = (string)null } };
+			menu.DataTextField = "Title";
+			menu.DataNavigateUrlField = "Url";
+			menu.DataBind();
+			Assert.Equal("Home Soon", MenuTreeTests.Tree(menu.Items));
+			Assert.Equal(string.Empty, menu.Items[1].NavigateUrl);
 		}
 	}
 }

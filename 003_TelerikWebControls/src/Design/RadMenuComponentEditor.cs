@@ -32,7 +32,8 @@ namespace Telerik.WebControls.Design
 			IDesignerHost host = (IDesignerHost) context.GetService(typeof(IDesignerHost));
 			IComponent comp = (IComponent)context.Instance;
 			RadMenuDesigner desginer = (RadMenuDesigner)host.GetDesigner(comp);
-			return desginer.InvokeItemsCollectionEditor();		
+			desginer.InvokeItemsCollectionEditor();
+			return value;
 		}
 
 		public override UITypeEditorEditStyle GetEditStyle(ITypeDescriptorContext context)

@@ -387,8 +387,12 @@ namespace Telerik.WebControls.Design
 		}
 		private bool EditMenuItems()
 		{
-			RadMenuEditorForm form = new RadMenuEditorForm(_menu);
-			return form.ShowDialog() == DialogResult.OK;
+			// the item template verbs are made again for the items the dialog leaves
+			_templateEditingVerbs = null;
+			using (RadMenuEditorForm form = new RadMenuEditorForm(_menu))
+			{
+				return form.ShowDialog() == DialogResult.OK;
+			}
 		}
 		#endregion
 

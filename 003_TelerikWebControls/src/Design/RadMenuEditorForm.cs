@@ -11,6 +11,7 @@ namespace Telerik.WebControls.Design
 	internal class RadMenuEditorForm : Telerik.WebControls.Design.Menu.ControlBuilderForm
 	{
 		private RadMenu menu;
+		private RadMenuItemCollection savedItems = new RadMenu().Items;
 
 		public RadMenuEditorForm(RadMenu menu):base()
 		{
@@ -26,6 +27,16 @@ namespace Telerik.WebControls.Design
 				node.Tag = tab;
 				nodes.Add(node);
 				CreateNodesFromTabs(tab.Items, node.Nodes);
+			}
+		}
+		private static void CopyItems(RadMenuItemCollection source, RadMenuItemCollection destination)
+		{
+			foreach(RadMenuItem item in source)
+			{
+				RadMenuItem copy = item.Clone();
+				copy.ID = item.ID;
+				destination.Add(copy);
+				CopyItems(item.Items, copy.Items);
 			}
 		}
 		private void TreeView_AfterSelect(object sender, TreeViewEventArgs e)
@@ -85,6 +96,17 @@ namespace Telerik.WebControls.Design
 			this.ResumeLayout(false);
 		}
 
+		// the items are edited in place: a dialog closed without OK puts back the ones it found
+		protected override void OnClosed(EventArgs e)
+		{
+			if(this.DialogResult != DialogResult.OK)
+			{
+				menu.Items.Clear();
+				CopyItems(savedItems, menu.Items);
+			}
+			base.OnClosed(e);
+		}
+
 		protected override void Dispose( bool disposing )
 		{
 			base.Dispose( disposing );
@@ -113,6 +135,7 @@ namespace Telerik.WebControls.Design
 		}
 		private void RadTabStripEditorForm_Load(object sender, System.EventArgs e)
 		{
+			CopyItems(menu.Items, savedItems);
 			CreateNodesFromTabs(menu.Items, treeView.Nodes);
 
 			if(treeView.Nodes.Count > 0)

@@ -29,36 +29,38 @@ namespace Telerik.WebControls.Design.Menu
 			GraphicsUnit graphicsUnit = GraphicsUnit.Pixel;
 			RectangleF imageBounds = bitmap.GetBounds(ref graphicsUnit);
 			int width = (int)imageBounds.Width, height = (int)imageBounds.Height;
-			GraphicsPath graphicsPath = new GraphicsPath();
-			
-			if (transparentColor != Color.FromArgb(255, 0, 255))
+			using (GraphicsPath graphicsPath = new GraphicsPath())
 			{
-				graphicsPath.AddRectangle(new Rectangle(0, 0, width, height));
-				return new Region(graphicsPath);
-			}
 			
-			//scan each pixel, grouping same color pixels in a region
-			for( int y = 0; y < height; y++)
-			{
-				for( int x = 0; x < width; x++ )
+				if (transparentColor != Color.FromArgb(255, 0, 255))
 				{
-					//if not transparentColor, try to group a region from that pixel
-					if (bitmap.GetPixel(x, y) != transparentColor)
+					graphicsPath.AddRectangle(new Rectangle(0, 0, width, height));
+					return new Region(graphicsPath);
+				}
+			
+				//scan each pixel, grouping same color pixels in a region
+				for( int y = 0; y < height; y++)
+				{
+					for( int x = 0; x < width; x++ )
 					{
-						int gX = x; //remeber the position of group start
-						//search the rectangular border of a color region
-						while (x < width && bitmap.GetPixel(x, y) != transparentColor) 
+						//if not transparentColor, try to group a region from that pixel
+						if (bitmap.GetPixel(x, y) != transparentColor)
 						{
-							x++;
-						}
+							int gX = x; //remeber the position of group start
+							//search the rectangular border of a color region
+							while (x < width && bitmap.GetPixel(x, y) != transparentColor) 
+							{
+								x++;
+							}
 
-						//add found region to graph
-						graphicsPath.AddRectangle(new Rectangle(gX, y, x - gX, 1));
+							//add found region to graph
+							graphicsPath.AddRectangle(new Rectangle(gX, y, x - gX, 1));
+						}
 					}
 				}
-			}
 			
-			return new Region(graphicsPath);
+				return new Region(graphicsPath);
+			}
 		}		
 	}
 }

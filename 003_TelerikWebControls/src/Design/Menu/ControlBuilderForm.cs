@@ -451,6 +451,7 @@ namespace Telerik.WebControls.Design.Menu
 					this.BackgroundImage = Image.FromStream(stream);
 					this.Region = BitmapToRegion.Convert((Bitmap)this.BackgroundImage);
 				}
+				bmp2.Dispose();
 			}		
 		}
 

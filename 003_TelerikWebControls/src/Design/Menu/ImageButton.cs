@@ -205,6 +205,10 @@ namespace Telerik.WebControls.Design.Menu
 			{
 				disabledImage.Dispose();
 			}
+			if(this.BackgroundImage != null)
+			{
+				this.BackgroundImage.Dispose();
+			}
 		}
 	}
 
