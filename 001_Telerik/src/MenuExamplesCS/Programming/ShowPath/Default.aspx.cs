@@ -48,7 +48,7 @@ namespace Telerik.MenuExamplesCS.Programming.ShowPath
 			for(int i=0; i < e.Item.Level; i++)
 			{
 				parent = (RadMenuItem)parent.Parent;
-				e.Item.Menu.FindItemByText(parent.Text).CssClass="focused";
+				parent.CssClass="focused";
 			}
 		}
 	}

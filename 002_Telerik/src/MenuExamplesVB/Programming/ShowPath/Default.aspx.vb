@@ -37,7 +37,7 @@ Namespace MenuExamplesVB.Programming.ShowPath
 			' itself.
 			For i = 0 To e.Item.Level - 1
 				currentItem = currentItem.Parent
-				e.Item.Menu.FindItemByText(currentItem.Text).CssClass = "focused"
+				currentItem.CssClass = "focused"
 			Next
 		End Sub
 	End Class

@@ -16,6 +16,8 @@ Namespace MenuExamplesVBNET.Menu.Examples.Design.ProgrammaticCreation
 		Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 			' Exclude that lines from the tutorial
 			Dim itemDay As Telerik.WebControls.RadMenuItem
+			' one reading of the clock serves every item, so the time and date agree
+			Dim currentTime As System.DateTime = System.DateTime.Now
 
 			'display current time in 3 submenus
 			Dim itemCurrentTime As New Telerik.WebControls.RadMenuItem()
@@ -27,15 +29,15 @@ Namespace MenuExamplesVBNET.Menu.Examples.Design.ProgrammaticCreation
 
 			Dim itemHours As New Telerik.WebControls.RadMenuItem()
 			' ToString adds no leading zero, so nine o'clock reads "Hours : 9".
-			itemHours.Text = "Hours : " + System.DateTime.Now.Hour.ToString()
+			itemHours.Text = "Hours : " + currentTime.Hour.ToString()
 			itemCurrentTime.Items.Add(itemHours)
 
 			Dim itemMinutes As New Telerik.WebControls.RadMenuItem()
-			itemMinutes.Text = "Minutes : " + System.DateTime.Now.Minute.ToString()
+			itemMinutes.Text = "Minutes : " + currentTime.Minute.ToString()
 			itemCurrentTime.Items.Add(itemMinutes)
 
 			Dim itemSeconds As New Telerik.WebControls.RadMenuItem()
-			itemSeconds.Text = "Seconds : " + System.DateTime.Now.Second.ToString()
+			itemSeconds.Text = "Seconds : " + currentTime.Second.ToString()
 			itemCurrentTime.Items.Add(itemSeconds)
 
 			'display current date in 3 submenus
@@ -45,16 +47,16 @@ Namespace MenuExamplesVBNET.Menu.Examples.Design.ProgrammaticCreation
 			RadMenu1.Items.Add(itemCurrentDate)
 
 			Dim itemYear As New Telerik.WebControls.RadMenuItem()
-			itemYear.Text = "Year : " + System.DateTime.Now.Year.ToString()
+			itemYear.Text = "Year : " + currentTime.Year.ToString()
 			itemCurrentDate.Items.Add(itemYear)
 
 			Dim itemMonth As New Telerik.WebControls.RadMenuItem()
 			' Month is a number from 1 to 12, not a name.
-			itemMonth.Text = "Month : " + System.DateTime.Now.Month.ToString()
+			itemMonth.Text = "Month : " + currentTime.Month.ToString()
 			itemCurrentDate.Items.Add(itemMonth)
 
 			itemDay = New Telerik.WebControls.RadMenuItem()
-			itemDay.Text = "Day : " + System.DateTime.Now.Day.ToString()
+			itemDay.Text = "Day : " + currentTime.Day.ToString()
 			itemCurrentDate.Items.Add(itemDay)
 
 			' Exclude that lines from the tutorial
