@@ -103,13 +103,11 @@ namespace Telerik.WebControls
 		}
 		#endregion
 
-		private void SetItemPropeties(RadMenuItem item, object dataItem) 
+		private void SetItemProperties(RadMenuItem item, object dataItem) 
 		{
 			PropertyDescriptorCollection props = TypeDescriptor.GetProperties(dataItem);
 									
-			string dataTextFieldValue;
-			
-			dataTextFieldValue = Eval(_menu.DataTextField, dataItem, props);
+			string dataTextFieldValue = Eval(_menu.DataTextField, dataItem, props);
 						
 			if (dataTextFieldValue != string.Empty) 
 			{
@@ -157,7 +155,7 @@ namespace Telerik.WebControls
 		private RadMenuItem CreateMenuItem(object dataItem, string dataMember, int depth) 
 		{		
 			RadMenuItem item = new RadMenuItem();		
-			SetItemPropeties(item, dataItem);
+			SetItemProperties(item, dataItem);
 			
 			return item;
 		}

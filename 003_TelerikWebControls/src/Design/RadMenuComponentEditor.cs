@@ -19,8 +19,8 @@ namespace Telerik.WebControls.Design
 		{
 			IDesignerHost host = (IDesignerHost) (_instance.Site.GetService(typeof(IDesignerHost)));
 			RadMenu menu = (RadMenu)_instance;
-			RadMenuDesigner desginer = (RadMenuDesigner)host.GetDesigner(menu);
-			return desginer.InvokeItemsCollectionEditor();		
+			RadMenuDesigner designer = (RadMenuDesigner)host.GetDesigner(menu);
+			return designer.InvokeItemsCollectionEditor();		
 		}
 	}
 
@@ -31,8 +31,8 @@ namespace Telerik.WebControls.Design
 		{
 			IDesignerHost host = (IDesignerHost) context.GetService(typeof(IDesignerHost));
 			IComponent comp = (IComponent)context.Instance;
-			RadMenuDesigner desginer = (RadMenuDesigner)host.GetDesigner(comp);
-			desginer.InvokeItemsCollectionEditor();
+			RadMenuDesigner designer = (RadMenuDesigner)host.GetDesigner(comp);
+			designer.InvokeItemsCollectionEditor();
 			return value;
 		}
 

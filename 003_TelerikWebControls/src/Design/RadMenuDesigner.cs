@@ -186,11 +186,11 @@ namespace Telerik.WebControls.Design
 		private void CreateProperty(string propertyName, IDictionary properties, System.Type converter)
 		{
 			PropertyDescriptor propertyDesc = (PropertyDescriptor)properties[propertyName];
-			Attribute[] properyAttrs = new Attribute[propertyDesc.Attributes.Count + 1];
-			propertyDesc.Attributes.CopyTo(properyAttrs,0);
-			properyAttrs[propertyDesc.Attributes.Count] = new TypeConverterAttribute(converter);
+			Attribute[] propertyAttrs = new Attribute[propertyDesc.Attributes.Count + 1];
+			propertyDesc.Attributes.CopyTo(propertyAttrs,0);
+			propertyAttrs[propertyDesc.Attributes.Count] = new TypeConverterAttribute(converter);
 			properties[propertyDesc.Name] = TypeDescriptor.CreateProperty(GetType(),
-				propertyDesc.Name, typeof(string),properyAttrs);
+				propertyDesc.Name, typeof(string),propertyAttrs);
 		}
 
 		protected override void PreFilterProperties(IDictionary properties)
@@ -346,7 +346,7 @@ namespace Telerik.WebControls.Design
 		{
 			ComponentEditor editor =  new RadMenuComponentEditor(this.Component);
 			
-			editor.EditComponent((object)Component);
+			editor.EditComponent(Component);
 		}
 		internal bool InvokeItemsCollectionEditor()
 		{

@@ -19,14 +19,14 @@ namespace Telerik.WebControls.Design
 			InitializeComponent();
 		}
 		#region Events
-		private void CreateNodesFromTabs(RadMenuItemCollection tabs, TreeNodeCollection nodes)
+		private void CreateNodesFromItems(RadMenuItemCollection items, TreeNodeCollection nodes)
 		{
-			foreach(RadMenuItem tab in tabs)
+			foreach(RadMenuItem item in items)
 			{
-				TreeNode node = new TreeNode((tab.Text == string.Empty)? tab.ID : tab.Text);
-				node.Tag = tab;
+				TreeNode node = new TreeNode((item.Text == string.Empty)? item.ID : item.Text);
+				node.Tag = item;
 				nodes.Add(node);
-				CreateNodesFromTabs(tab.Items, node.Nodes);
+				CreateNodesFromItems(item.Items, node.Nodes);
 			}
 		}
 		private static void CopyItems(RadMenuItemCollection source, RadMenuItemCollection destination)
@@ -41,7 +41,7 @@ namespace Telerik.WebControls.Design
 		}
 		private void TreeView_AfterSelect(object sender, TreeViewEventArgs e)
 		{			
-			propertyGrid.SelectedObject = (IRadMenuItemContainer) e.Node.Tag;
+			propertyGrid.SelectedObject = e.Node.Tag;
 			propertyGrid.Update();
 		}
 		#endregion
@@ -72,10 +72,10 @@ namespace Telerik.WebControls.Design
 			this.btnCancel.Click+=new EventHandler(btnCancel_Click);
 
 			this.addRootItemButton.Name = "addRootItemButton";
-			this.addRootItemButton.Click += new EventHandler(this.addRootTabButton_Click);
+			this.addRootItemButton.Click += new EventHandler(this.addRootItemButton_Click);
       
 			this.addChildItemButton.Name = "addChildItemButton";
-			this.addChildItemButton.Click += new EventHandler(this.addChildTabButton_Click);
+			this.addChildItemButton.Click += new EventHandler(this.addChildItemButton_Click);
       
 			this.removeButton.Name = "removeButton";
 			this.removeButton.Click += new EventHandler(this.removeButton_Click);
@@ -91,7 +91,7 @@ namespace Telerik.WebControls.Design
 
 			this.ClientSize = new System.Drawing.Size(600, 425);
 			this.Name = "RadMenuEditorForm";
-			this.Load += new System.EventHandler(this.RadTabStripEditorForm_Load);
+			this.Load += new System.EventHandler(this.RadMenuEditorForm_Load);
 
 			this.ResumeLayout(false);
 		}
@@ -129,14 +129,14 @@ namespace Telerik.WebControls.Design
 				RadMenuItem item = (RadMenuItem)e.Node.Tag;
 				item.Text = e.Label;
 				e.Node.Text = e.Label;
-				propertyGrid.SelectedObject = (IRadMenuItemContainer) e.Node.Tag;
+				propertyGrid.SelectedObject = e.Node.Tag;
 				propertyGrid.Update();
 			}
 		}
-		private void RadTabStripEditorForm_Load(object sender, System.EventArgs e)
+		private void RadMenuEditorForm_Load(object sender, System.EventArgs e)
 		{
 			CopyItems(menu.Items, savedItems);
-			CreateNodesFromTabs(menu.Items, treeView.Nodes);
+			CreateNodesFromItems(menu.Items, treeView.Nodes);
 
 			if(treeView.Nodes.Count > 0)
 			{
@@ -155,7 +155,7 @@ namespace Telerik.WebControls.Design
 			this.DialogResult = DialogResult.Cancel;
 			this.Close();
 		}
-		private void addRootTabButton_Click(object sender, EventArgs e)
+		private void addRootItemButton_Click(object sender, EventArgs e)
 		{
 			RadMenuItem item = new RadMenuItem();
 			menu.Items.Add(item);			
@@ -166,7 +166,7 @@ namespace Telerik.WebControls.Design
 			treeView.Nodes.Add(node);
 			treeView.SelectedNode = treeView.Nodes[ treeView.Nodes.Count - 1];
 		}
-		private void addChildTabButton_Click(object sender, System.EventArgs e)
+		private void addChildItemButton_Click(object sender, System.EventArgs e)
 		{
 			if(treeView.SelectedNode == null)
 			{

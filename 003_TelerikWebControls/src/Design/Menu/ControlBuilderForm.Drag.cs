@@ -8,7 +8,7 @@ namespace Telerik.WebControls.Design.Menu
 		/// <summary>
 		/// Remembers where the borderless form was grabbed, so that MouseMove drags it from there.
 		/// </summary>
-		private void RadTabStripEditorForm_MouseDown(object sender, MouseEventArgs e)
+		private void ControlBuilderForm_MouseDown(object sender, MouseEventArgs e)
 		{
 			mouseOffset = new Point(-e.X, -e.Y);
 		}

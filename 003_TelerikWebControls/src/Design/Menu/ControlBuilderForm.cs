@@ -60,8 +60,6 @@ namespace Telerik.WebControls.Design.Menu
 	
 			protected override void OnPaint(PaintEventArgs e) 
 			{
-				Rectangle r = new	Rectangle(0, 0, Width, Height);
-	
 				using (SolidBrush brush = new SolidBrush(Color.FromArgb(128, this.ForeColor))) 
 				{
 					e.Graphics.DrawString(Text, this.Font, brush, 0, 0);
@@ -314,8 +312,8 @@ namespace Telerik.WebControls.Design.Menu
 			this.ShowInTaskbar = false;
 			this.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent;
 			this.Text = "RadMenu Builder";
-			this.MouseMove += new System.Windows.Forms.MouseEventHandler(this.RadTabStripEditorForm_MouseMove);
-			this.MouseDown += new System.Windows.Forms.MouseEventHandler(this.RadTabStripEditorForm_MouseDown);
+			this.MouseMove += new System.Windows.Forms.MouseEventHandler(this.ControlBuilderForm_MouseMove);
+			this.MouseDown += new System.Windows.Forms.MouseEventHandler(this.ControlBuilderForm_MouseDown);
 			this.Load += new System.EventHandler(this.ControlBuilderForm_Load);
 			this.ResumeLayout(false);
 		}
@@ -407,7 +405,7 @@ namespace Telerik.WebControls.Design.Menu
 		{
 		}
 
-		private void RadTabStripEditorForm_MouseMove(object sender, System.Windows.Forms.MouseEventArgs e)
+		private void ControlBuilderForm_MouseMove(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
 			if( e.Button == MouseButtons.Left ) 
 			{
@@ -421,13 +419,13 @@ namespace Telerik.WebControls.Design.Menu
 		private void label1_MouseDown(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
 			MouseEventArgs newArgs = new MouseEventArgs(e.Button, e.Clicks, e.X + label1.Location.X, e.Y + label1.Location.Y, e.Delta);
-			RadTabStripEditorForm_MouseDown(sender, newArgs);
+			ControlBuilderForm_MouseDown(sender, newArgs);
 		}
 
 		private void label1_MouseMove(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
 			MouseEventArgs newArgs = new MouseEventArgs(e.Button, e.Clicks, e.X + label1.Location.X, e.Y + label1.Location.Y, e.Delta);
-			RadTabStripEditorForm_MouseMove(sender, newArgs);
+			ControlBuilderForm_MouseMove(sender, newArgs);
 		}
 
 		private void ControlBuilderForm_Load(object sender, System.EventArgs e)

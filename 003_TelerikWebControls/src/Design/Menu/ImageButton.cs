@@ -216,7 +216,7 @@ namespace Telerik.WebControls.Design.Menu
 	{
 		public override object EditValue(ITypeDescriptorContext context, IServiceProvider provider, object value)
 		{
-			if ((provider != null) && (IWindowsFormsEditorService)provider.GetService(typeof(IWindowsFormsEditorService)) != null)
+			if ((provider != null) && provider.GetService(typeof(IWindowsFormsEditorService)) != null)
 			{
 				IComponent component = null;
 				if (context.Instance is IComponent)
@@ -271,7 +271,7 @@ namespace Telerik.WebControls.Design.Menu
 		{
 			string documentUrl = string.Empty;
 			string url = null;
-			ISite site = (component.Site != null) ? component.Site : ((System.Web.UI.Control)((RadMenuItem)component).Menu).Site;
+			ISite site = (component.Site != null) ? component.Site : ((RadMenuItem)component).Menu.Site;
 			if (site == null)
 			{
 				return null;
