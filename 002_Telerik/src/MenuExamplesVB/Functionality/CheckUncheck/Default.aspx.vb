@@ -49,20 +49,20 @@ Namespace MenuExamplesVB.Functionality.CheckUncheck
                 End If
             End If
 
-            Dim item1 As RadMenuItem
+            Dim modeItem As RadMenuItem
             ' Label1 gets the text of the last "mode" item that has an image.
-            For Each item1 In e.Item.Menu.FindItemByValue("mode").Items
-                If item1.ImageUrl <> String.Empty Then
-                    Me.Label1.Text = item1.Text
+            For Each modeItem In e.Item.Menu.FindItemByValue("mode").Items
+                If modeItem.ImageUrl <> String.Empty Then
+                    Me.Label1.Text = modeItem.Text
                 End If
             Next
 
-            ' Advanced items map in order to labels starting at Label2, so the third item (index
-            ' 4) sets Label4; each item needs its label.
+            ' Advanced items map in order to labels starting at Label2, so the third item sets
+            ' Label4; each item needs its label.
             Dim index As Integer = 2
-            Dim item2 As RadMenuItem
-            For Each item2 In e.Item.Menu.FindItemByValue("advanced").Items
-                If (item2.ImageUrl <> String.Empty) Then
+            Dim advancedItem As RadMenuItem
+            For Each advancedItem In e.Item.Menu.FindItemByValue("advanced").Items
+                If (advancedItem.ImageUrl <> String.Empty) Then
                     CType(FindControl(("Label" + index.ToString())), Label).Text = "ON"
                 Else
                     CType(FindControl(("Label" + index.ToString())), Label).Text = "OFF"

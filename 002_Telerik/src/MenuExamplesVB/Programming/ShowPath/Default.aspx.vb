@@ -25,8 +25,8 @@ Namespace MenuExamplesVB.Programming.ShowPath
 		''' keep the "focused" class.
 		''' </summary>
 		Private Sub RadMenu1_ItemClick(ByVal sender As Object, ByVal e As Telerik.WebControls.RadMenuEventArgs) Handles RadMenu1.ItemClick
-			For Each st As Telerik.WebControls.RadMenuItem In e.Item.Menu.GetAllItems()
-				st.CssClass = ""
+			For Each item As Telerik.WebControls.RadMenuItem In e.Item.Menu.GetAllItems()
+				item.CssClass = ""
 			Next
 
 			e.Item.CssClass = "focused"

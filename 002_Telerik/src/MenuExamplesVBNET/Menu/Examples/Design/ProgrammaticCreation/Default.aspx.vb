@@ -15,7 +15,6 @@ Namespace MenuExamplesVBNET.Menu.Examples.Design.ProgrammaticCreation
 		''' </summary>
 		Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 			' Exclude that lines from the tutorial
-			Dim itemDay As Telerik.WebControls.RadMenuItem
 			' one reading of the clock serves every item, so the time and date agree
 			Dim currentTime As System.DateTime = System.DateTime.Now
 
@@ -55,7 +54,7 @@ Namespace MenuExamplesVBNET.Menu.Examples.Design.ProgrammaticCreation
 			itemMonth.Text = "Month : " + currentTime.Month.ToString()
 			itemCurrentDate.Items.Add(itemMonth)
 
-			itemDay = New Telerik.WebControls.RadMenuItem()
+			Dim itemDay As New Telerik.WebControls.RadMenuItem()
 			itemDay.Text = "Day : " + currentTime.Day.ToString()
 			itemCurrentDate.Items.Add(itemDay)
 
