@@ -8,7 +8,7 @@ namespace RadMenu.Tests
 	/// </summary>
 	public class CSharpPageTests
 	{
-		private const string Examples = "/001_Telerik/src/";
+		private const string Examples = "/Telerik.QuickStart/";
 
 		private static object Focused()
 		{

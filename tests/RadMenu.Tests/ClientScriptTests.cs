@@ -12,7 +12,7 @@ namespace RadMenu.Tests
 		[Fact]
 		public void PointingOpensNestedGroupsAndLeavingClosesThemAfterTheDelay()
 		{
-			IWebDriver browser = Site.Open("/001_Telerik/src/MenuExamplesCS/Programming/ShowPath/Default.aspx");
+			IWebDriver browser = Site.Open("/Telerik.QuickStart/MenuExamplesCS/Programming/ShowPath/Default.aspx");
 			IWebElement grid = browser.FindElement(By.XPath("//span[text()='Grid']"));
 			Site.Hover(browser.FindElement(By.XPath("//span[text()='Products']")));
 			Site.WaitFor("return RadMenu1.Items[0].IsOpen");
@@ -31,7 +31,7 @@ namespace RadMenu.Tests
 		[Fact]
 		public void ItemClickingHandlerThatReturnsFalseStopsThePostBack()
 		{
-			IWebDriver browser = Site.Open("/001_Telerik/src/MenuExamplesCSharp/Menu/Examples/Design/ServerEvents/DefaultCS.aspx");
+			IWebDriver browser = Site.Open("/Telerik.QuickStart/MenuExamplesCSharp/Menu/Examples/Design/ServerEvents/DefaultCS.aspx");
 			Site.Run("window.Refuse = function (menu, eventArgs) { window.refused = eventArgs.Item.Text; return false; }; Menu1.Settings.OnClientItemClicking = 'Refuse';");
 			Site.Run("document.documentElement.setAttribute('data-old', '1')");
 			browser.FindElement(By.XPath("//span[text()='Help']")).Click();

@@ -8,7 +8,7 @@ Imports OpenQA.Selenium.Chrome
 Friend Module Site
     Private _browser As ChromeDriver
 
-    Public Const Examples As String = "/002_Telerik/src/"
+    Public Const Examples As String = "/Telerik/"
 
     Public ReadOnly Property Browser As ChromeDriver
         Get
